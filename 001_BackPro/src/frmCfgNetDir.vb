@@ -78,7 +78,7 @@ Public Class frmCfgNetDir
                             If VARS_CONFIG.VAR_KOREA_TF Then
                                 fnMessageBox(MessageType.MsgEtcExclamation, "이미사용중인 문자입니다.")
                             Else
-                                fnMessageBox(MessageType.MsgEtcExclamation, "Check Password.")
+                                fnMessageBox(MessageType.MsgEtcExclamation, "The drive letter is already in use.")
                             End If
                             txtAlpha.Focus()
                             Exit Sub

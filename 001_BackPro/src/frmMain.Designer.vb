@@ -137,6 +137,7 @@ Partial Class frmMain
         'Timer1
         '
         Me.Timer1.Interval = 1000
+        Me.Timer1.Enabled = true
         '
         'BackgroundWorker1
         '

@@ -13,6 +13,7 @@ Public Class frmMain
     Dim VAR_PROGRAM_RUN As Boolean = False
     Dim dtStartTime As DateTime = Now
     Private dtRealTime As DataTable
+    Private arlWatcher As New ArrayList
     Delegate Sub fnReceiveShowDele(ByVal dtFileListNew As DataTable)
 
     Public Sub New()
@@ -55,6 +56,7 @@ Public Class frmMain
         End Try
         Try
             Timer2.Stop()
+            Call fnSetRealTimeWatcher()
             lvListItem.BeginUpdate()
             lvListItem.Items.Clear()
             If dtBackSchedule.Rows.Count > 0 Then
@@ -853,6 +855,7 @@ Public Class frmMain
             dr("FullName") = e.FullPath
             dr("BackupTF") = 0
             dtRealTime.Rows.Add(dr)
+            Timer2.Start()
         Catch ex As Exception
             mdCommonFunction.fnErrorReport(Me.Text, ex, "OnFileChangedData:" & e.FullPath)
         Finally
@@ -963,5 +966,68 @@ Public Class frmMain
 
     Private Sub Timer2_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer2.Tick
         Timer2.Stop()
+        ' While a backup run is busy the queued files wait for a later tick.
+        If BackgroundWorker1.IsBusy Then
+            Timer2.Start()
+            Exit Sub
+        End If
+        Try
+            Using sw As New StreamWriter(Application.StartupPath & "\LOG\Log_" & Now.ToString("yyyyMMdd") & ".log", True)
+                For Each drFile As DataRow In dtRealTime.Select("BackupTF = 0")
+                    For Each dr As DataRow In dtBackSchedule.Rows
+                        If dr("SourceFolder").ToString = drFile("SourceFolder") Then Call fnRealTimeCopy(sw, dr, drFile("FullName"))
+                    Next
+                    drFile("BackupTF") = 1
+                Next
+            End Using
+        Catch ex As Exception
+            Call mdCommonFunction.fnErrorReport(Me.Text, ex)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Makes anew one watcher for each schedule in use with real-time backup, on its source folder
+    ''' and subfolders, raising its events on the form's thread.
+    ''' </summary>
+    Private Sub fnSetRealTimeWatcher()
+        For Each fsw As FileSystemWatcher In arlWatcher
+            fsw.Dispose()
+        Next
+        arlWatcher.Clear()
+        For Each dr As DataRow In dtBackSchedule.Rows
+            If dr("Status").ToString = "C" And dr("RealTime").ToString = "C" Then
+                Try
+                    Dim fsw As New FileSystemWatcher(dr("SourceFolder").ToString)
+                    fsw.IncludeSubdirectories = True
+                    fsw.SynchronizingObject = Me
+                    AddHandler fsw.Created, AddressOf OnFileChangedData
+                    AddHandler fsw.Changed, AddressOf OnFileChangedData
+                    fsw.EnableRaisingEvents = True
+                    arlWatcher.Add(fsw)
+                Catch ex As Exception
+                    Call mdCommonFunction.fnErrorReport(Me.Text, ex, dr("SourceFolder").ToString)
+                End Try
+            End If
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Copies one file of a real-time schedule to the same relative path under its TargetFolder,
+    ''' unless its folder is named in NoBackup, and logs it in the layout fnRunBackMain uses.
+    ''' </summary>
+    Private Sub fnRealTimeCopy(ByVal sw As StreamWriter, ByVal dr As DataRow, ByVal strFullName As String)
+        Try
+            Dim oInfo As New FileInfo(strFullName)
+            If oInfo.Exists = False Then Exit Sub
+            If InStr("," & dr("NoBackup").ToString.ToUpper, "," & oInfo.Directory.Name.ToUpper) > 0 Then Exit Sub
+            Dim strTargetFile As String = dr("TargetFolder") & Mid(strFullName, dr("SourceFolder").ToString.Length + 1)
+            Dim strCFileChangeState As String = "신규               "
+            If IO.File.Exists(strTargetFile) Then strCFileChangeState = DF_FILE_INFO.fnFileLastWriteTime(strTargetFile).ToString("yyyy-MM-dd HH:mm:ss")
+            IO.Directory.CreateDirectory(Path.GetDirectoryName(strTargetFile))
+            IO.File.Copy(strFullName, strTargetFile, True)
+            sw.WriteLine(strCFileChangeState & vbTab & oInfo.LastWriteTime.ToString("yyyy-MM-dd HH:mm:ss") & vbTab & oInfo.Length & vbTab & oInfo.FullName)
+        Catch ex As Exception
+            Call mdCommonFunction.fnErrorReport(Me.Text, ex, "fnRealTimeCopy:" & strFullName)
+        End Try
     End Sub
 End Class

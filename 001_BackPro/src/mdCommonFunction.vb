@@ -65,8 +65,17 @@ Module mdCommonFunction
 #End Region
 
 
+    ''' <summary>
+    ''' Appends one line (time, form, job, item) to the day's work-log file beside the error file.
+    ''' </summary>
     Public Sub fnWorkingLog(ByVal strFormName As String, ByVal JobDiv As WorkingLogDiv, ByVal strWorkLog As String)
-
+        Try
+            Using sw As New StreamWriter("WorkLog_" + Now.ToString("yyyyMMdd") + ".txt", True)
+                sw.WriteLine("[" + Now.ToString + "]" + strFormName + vbTab + fnGetJobLogDivText(JobDiv) + vbTab + strWorkLog)
+            End Using
+        Catch ex As Exception
+            fnErrorReport("fnWorkingLog", ex)
+        End Try
     End Sub
 #End Region
 #Region "메세지 표기"
