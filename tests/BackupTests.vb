@@ -63,6 +63,8 @@ Public Class BackupTests
             frm.lvPath.Items(0).Checked = False
             frm.btnDirectRun.PerformClick()
             Assert.Equal("Check Folder", arlMessages(0))
+            Assert.Equal("RUN", frm.btnDirectRun.Text)
+            Assert.True(frm.pnlLeft.Enabled)
         End Using
     End Sub
 

@@ -408,6 +408,11 @@ Public Class frmMain
             Else
                 MsgBox("Check Folder", MsgBoxStyle.Exclamation)
             End If
+            ' Nothing runs, so the run state set above is undone as RunWorkerCompleted does.
+            btnDirectRun.Text = IIf(VARS_CONFIG.VAR_KOREA_TF, "즉시백업", "RUN")
+            TimerProgress.Stop()
+            ProgressBar1.Visible = False
+            pnlLeft.Enabled = True
         End If
     End Function
 
