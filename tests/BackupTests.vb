@@ -87,6 +87,10 @@ Public Class BackupTests
 
     <Fact>
     Public Sub Timer_RunsTheSchedulesOfTodayAtTheirMinute()
+        ' Far enough from the next minute for the window to be up when it comes.
+        Do While Now.Second >= 50
+            Threading.Thread.Sleep(200)
+        Loop
         Dim dtNext As Date = Now.AddMinutes(1)
         Dim strToday As String = dtNext.DayOfWeek.ToString.Substring(0, 3)
         Dim strOtherDay As String = dtNext.AddDays(1).DayOfWeek.ToString.Substring(0, 3)
@@ -114,7 +118,7 @@ Public Class BackupTests
             fnWriteFile(Path.Combine(strSource, "skip", "no.txt"), "no", Now)
             fnWriteFile(Path.Combine(strSource, "sub", "new.txt"), "first", Now)
             fnWait(Function() File.Exists(Path.Combine(strTarget, "sub", "new.txt")))
-            File.WriteAllText(Path.Combine(strSource, "sub", "new.txt"), "second")
+            fnWriteFile(Path.Combine(strSource, "sub", "new.txt"), "second", Now.AddSeconds(5))
             fnWait(Function() File.ReadAllText(Path.Combine(strTarget, "sub", "new.txt")) = "second")
         End Using
         Assert.False(File.Exists(Path.Combine(strTarget, "skip", "no.txt")))
