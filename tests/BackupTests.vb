@@ -18,6 +18,7 @@ Public Class BackupTests
         fnWriteFile(Path.Combine(strTarget, "readonly.txt"), "target", dtOld)
         File.SetAttributes(Path.Combine(strTarget, "readonly.txt"), FileAttributes.ReadOnly)
         fnWriteFile(Path.Combine(strSource, "Skip", "skipped.txt"), "skip", dtOld)
+        fnWriteFile(Path.Combine(strSource, "sk", "kept.txt"), "kept", dtOld)
         fnWriteFile(Path.Combine(strFast, "unchanged.txt"), "old", dtOld)
         fnWriteFile(Path.Combine(strFast, "changed.txt"), "new", Now)
         fnWriteFile(Path.Combine(strUnchecked, "a.txt"), "a", Now)
@@ -38,6 +39,7 @@ Public Class BackupTests
         Assert.Equal("target", File.ReadAllText(Path.Combine(strTarget, "older.txt")))
         Assert.Equal("source", File.ReadAllText(Path.Combine(strTarget, "readonly.txt")))
         Assert.False(Directory.Exists(Path.Combine(strTarget, "Skip")))
+        Assert.Equal("kept", File.ReadAllText(Path.Combine(strTarget, "sk", "kept.txt")))
         Assert.True(File.Exists(Path.Combine(strFastTarget, "changed.txt")))
         Assert.False(File.Exists(Path.Combine(strFastTarget, "unchanged.txt")))
         Assert.False(Directory.Exists(strUnchecked & "_dst"))
@@ -66,6 +68,51 @@ Public Class BackupTests
             Assert.Equal("RUN", frm.btnDirectRun.Text)
             Assert.True(frm.pnlLeft.Enabled)
         End Using
+
+        ' Stopped while the files are counted, after the target folders are made: the fast row's
+        ' LastRunDate stays, so that a later fast run still copies them.
+        Dim strFast As String = fnNewFolder("stop_fast"), strFastTarget As String = fnNewFolder("stop_fast_dst")
+        Dim strMany As String = Path.Combine(strFast, "many"), strManyTarget As String = Path.Combine(strFastTarget, "many")
+        For i As Integer = 1 To 50
+            Directory.CreateDirectory(Path.Combine(strMany, "d" & i))
+            For j As Integer = 1 To 200
+                File.Create(Path.Combine(strMany, "d" & i, j & ".txt")).Dispose()
+            Next
+        Next
+        fnClearData(fnSchedule(strFast, strFastTarget, , , True))
+        Using frm As frmMain = fnStartMain()
+            frm.btnDirectRun.PerformClick()
+            Dim dtEnd As Date = Now.AddSeconds(10)
+            Do Until (Directory.Exists(strManyTarget) AndAlso Directory.GetDirectories(strManyTarget).Length = 50) OrElse Now > dtEnd
+            Loop
+            frm.btnDirectRun.PerformClick()
+            fnWait(Function() frm.btnDirectRun.Text = "RUN")
+        End Using
+        Assert.Equal(New Date(1900, 1, 1), CDate(fnReadSchedules.Rows(0)("LastRunDate")))
+    End Sub
+
+    <Fact>
+    Public Sub BackupNow_FilesAddedDuringTheRunAreCopied_WithoutEndingTheProgram()
+        Dim strSource As String = fnNewFolder("added_src"), strTarget As String = fnNewFolder("added_dst")
+        Dim strAdded As String = fnNewFolder("added_later")
+        Directory.CreateDirectory(Path.Combine(strSource, "x", "y"))
+        For i As Integer = 1 To 200
+            File.WriteAllText(Path.Combine(strSource, "x", i & ".txt"), "x")
+        Next
+        For i As Integer = 1 To 2000
+            File.WriteAllText(Path.Combine(strAdded, i & ".txt"), "y")
+        Next
+        fnClearData(fnSchedule(strSource, strTarget))
+        Using frm As frmMain = fnStartMain()
+            frm.btnDirectRun.PerformClick()
+            ' Once x is being copied the count is done: the files put in x/y now take the copied
+            ' number past it while the progress timer ticks.
+            fnWait(Function() Directory.Exists(Path.Combine(strTarget, "x")) AndAlso Directory.GetFiles(Path.Combine(strTarget, "x")).Length > 0)
+            Directory.Delete(Path.Combine(strSource, "x", "y"))
+            Directory.Move(strAdded, Path.Combine(strSource, "x", "y"))
+            fnWait(Function() frm.btnDirectRun.Text = "RUN", 60)
+        End Using
+        Assert.Equal(2000, Directory.GetFiles(Path.Combine(strTarget, "x", "y")).Length)
     End Sub
 
     <Fact>

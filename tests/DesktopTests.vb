@@ -3,26 +3,34 @@ Imports Microsoft.Win32
 ''' <summary>Jobs 10 to 12: auto start, the tray icon and the network drive.</summary>
 Public Class DesktopTests
 
+    ''' <summary>
+    ''' The Run key, opened by the same name as frmMain opens it, so that Mono's registry shares its
+    ''' values. Opened anew for each use: there, closing one key empties the others of its name.
+    ''' </summary>
+    Private Function fnRunKey() As RegistryKey
+        Return Registry.LocalMachine.CreateSubKey("Software\\Microsoft\\Windows\\CurrentVersion\\Run")
+    End Function
+
     <Fact>
     Public Sub AutoStart_CheckBoxWritesAndRemovesTheRunValue_AndASetValueStartsMinimised()
-        ' Opened by the same name as frmMain opens it, so that Mono's registry shares its values.
-        Dim regRun As RegistryKey = Registry.LocalMachine.CreateSubKey("Software\\Microsoft\\Windows\\CurrentVersion\\Run")
-        regRun.DeleteValue("100Pro", False)
+        fnRunKey.DeleteValue("100Pro", False)
         fnClearData()
         Using frm As frmMain = fnStartMain()
             Assert.False(frm.chkAutoStart.Checked)
             Assert.Equal(FormWindowState.Normal, frm.WindowState)
             frm.chkAutoStart.Checked = True
-            Assert.Equal(Application.ExecutablePath, regRun.GetValue("100Pro"))
+            Assert.Equal(Application.ExecutablePath, fnRunKey.GetValue("100Pro"))
             frm.chkAutoStart.Checked = False
-            Assert.Null(regRun.GetValue("100Pro"))
+            Assert.Null(fnRunKey.GetValue("100Pro"))
             frm.chkAutoStart.Checked = True
         End Using
         Using frm As frmMain = fnStartMain()
             Assert.True(frm.chkAutoStart.Checked)
             Assert.Equal(FormWindowState.Minimized, frm.WindowState)
         End Using
-        regRun.DeleteValue("100Pro", False)
+        Using regRun As RegistryKey = fnRunKey()
+            regRun.DeleteValue("100Pro", False)
+        End Using
     End Sub
 
     <Fact>
@@ -49,7 +57,7 @@ Public Class DesktopTests
     End Sub
 
     Private Sub fnSaveDrive(ByVal strLetter As String)
-        For Each strConnected As String In {"X", "Y", "Z"}
+        For Each strConnected As String In {"D", "X", "Y", "Z"}
             DF.fnConnectNetDirDis(strConnected)
         Next
         objSettings.SET_Net_IP = "server"
@@ -93,6 +101,7 @@ Public Class DesktopTests
     Public Sub NetworkDrive_PasswordsMustMatch_AndEachConnectAnswerShowsItsMessage()
         fnSaveDrive("Z")
         DF.fnConnectNetDir("Y:", "server\share", "user", "")
+        DF.fnConnectNetDir("D:", "server\share", "user", "")
         Using dlg As New frmCfgNetDir
             dlg.Show()
             Assert.Equal("Check Password.", fnConnect(dlg, "X", "share", "user", "other"))
@@ -101,6 +110,8 @@ Public Class DesktopTests
             Assert.Equal("Check ID or Password.", fnConnect(dlg, "X", "share", "", "pw"))
             Assert.Equal("Check IP or Home Directory.", fnConnect(dlg, "X", "", "user", "pw"))
             Assert.Equal(DialogResult.None, dlg.DialogResult)
+            ' The answers of the failed tries are not drive letters: D stays connected.
+            Assert.Equal("B", DF.fnConnectNetDir("D:", "server\share", "user", ""))
             Assert.Equal("Saved.", fnConnect(dlg, "X:", "share", "user", "pw"))
             Assert.Equal(DialogResult.OK, dlg.DialogResult)
             Assert.Equal("X", objSettings.SET_Net_Alpha)

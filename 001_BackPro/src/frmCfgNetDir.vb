@@ -2,7 +2,7 @@ Public Class frmCfgNetDir
 
     ''' <summary>
     ''' Holds the drive letter mapped when the dialog opened, so OK can drop that mapping before
-    ''' connecting again. After a connect attempt it holds the result code instead.
+    ''' connecting again. Once dropped it is empty.
     ''' </summary>
     Private strDir As String = ""
     Private Sub frmCfgNetDir_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
@@ -62,11 +62,11 @@ Public Class frmCfgNetDir
                     End If
 
                 Else
-                    strDir = fnConnectNetDir(.SET_Net_Alpha & ":", .SET_Net_IP & "\" & .SET_Net_Home, .SET_Net_ID, .SET_Net_PWD)
+                    Dim strResult As String = fnConnectNetDir(.SET_Net_Alpha & ":", .SET_Net_IP & "\" & .SET_Net_Home, .SET_Net_ID, .SET_Net_PWD)
 
                     ' Settings are saved only on "A"; other results leave the edited values
                     ' unsaved.
-                    Select Case strDir
+                    Select Case strResult
                         Case Is = "A"
 
                             fnMessageBox(MessageType.MsgCompliteInsert)

@@ -467,9 +467,9 @@ Public Class frmMain
 
                         Try
                             ' NoBackup is a comma-separated list of folder names. Only the
-                            ' folder's own name is tested, upper-cased on both sides, with a
-                            ' leading comma so the match starts at an entry boundary.
-                            If InStr("," & dr("NoBackup").ToString.ToUpper, "," & dirInfo.Name.ToUpper) = 0 Then
+                            ' folder's own name is tested, upper-cased on both sides, with commas
+                            ' around both so that only a whole entry matches.
+                            If InStr("," & dr("NoBackup").ToString.ToUpper & ",", "," & dirInfo.Name.ToUpper & ",") = 0 Then
                                 If IO.Directory.Exists(strTargetFolder & "\" & strRelPath) = False Then
                                     IO.Directory.CreateDirectory(strTargetFolder & "\" & strRelPath)
                                 End If
@@ -491,7 +491,7 @@ Public Class frmMain
 
                     dirInfo = arr(0)
                     If blnRunTF = False Then Exit For
-                    If InStr("," & dr("NoBackup").ToString.ToUpper, "," & dirInfo.Name.ToUpper) = 0 Then
+                    If InStr("," & dr("NoBackup").ToString.ToUpper & ",", "," & dirInfo.Name.ToUpper & ",") = 0 Then
                         ' All files are counted before any copying so the progress bar has its
                         ' maximum. The counts are reset per schedule row, so progress is per row.
                         intAllCount += dirInfo.GetFiles.Length
@@ -504,7 +504,7 @@ Public Class frmMain
                         dirInfo = arr(0)
                         If blnRunTF = False Then Exit For
                         strRelPath = Mid(dirInfo.FullName, strSourceFolder.Length + 1, dirInfo.FullName.Length)
-                        If InStr("," & dr("NoBackup").ToString.ToUpper, "," & dirInfo.Name.ToUpper) = 0 Then
+                        If InStr("," & dr("NoBackup").ToString.ToUpper & ",", "," & dirInfo.Name.ToUpper & ",") = 0 Then
                             For Each oInfo As FileInfo In dirInfo.GetFiles
                                 If blnRunTF = False Then Exit Sub
                                 strRelFile = Mid(oInfo.FullName, strSourceFolder.Length + 1, oInfo.FullName.Length)
@@ -569,9 +569,9 @@ Public Class frmMain
                         End If
                     Next
 
-                    ' LastRunDate moves only after this row's file loop ends without leaving the
-                    ' method. It is written to disk in RunWorkerCompleted.
-                    dr("LastRunDate") = Now
+                    ' LastRunDate moves only after this row's file loop ends without a stop. It is
+                    ' written to disk in RunWorkerCompleted.
+                    If blnRunTF Then dr("LastRunDate") = Now
 
                 Catch ex As Exception
                     Call mdCommonFunction.fnErrorReport(Me.Text, ex)
@@ -692,6 +692,7 @@ Public Class frmMain
             ' Auto start is detected by a non-empty value under the machine-wide Run key. Opening
             ' it writable needs admin rights, and failures are only reported.
             Me.chkAutoStart.Checked = regKey.GetValue("100Pro", "").ToString <> ""
+            regKey.Close()
             If chkAutoStart.Checked = True Then
                 Me.WindowState = FormWindowState.Minimized
             End If
@@ -716,8 +717,10 @@ Public Class frmMain
             Dim objSettings As My.MySettings = My.Settings
             If objSettings.SET_Net_Alpha.Length > 0 Then
                 strReturn = DF.fnConnectNetDir(objSettings.SET_Net_Alpha & ":", objSettings.SET_Net_IP & "\" & objSettings.SET_Net_Home, objSettings.SET_Net_ID, objSettings.SET_Net_PWD)
+                If strReturn <> "A" Then Call mdCommonFunction.fnErrorReport(Me.Text, "Network drive not connected: " & strReturn, "", objSettings.SET_Net_Alpha & ":")
             End If
         Catch ex As Exception
+            Call mdCommonFunction.fnErrorReport(Me.Text, ex)
         End Try
     End Sub
 
@@ -734,6 +737,7 @@ Public Class frmMain
                     regKey.DeleteValue("100Pro")
                 End If
             End If
+            regKey.Close()
         Catch ex As Exception
             Call mdCommonFunction.fnErrorReport(Me.Text, ex)
         End Try
@@ -847,9 +851,10 @@ Public Class frmMain
 
     Private Sub TimerProgress_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TimerProgress.Tick
         lblFile.Text = DF.fnFormatComma(intAllCount_Current, 2, False, False) & "/" & DF.fnFormatComma(intAllCount, 2, False, False) & "    " & strCurrentFileName
-        ' Maximum is set before Value because Value may not exceed Maximum.
+        ' Maximum is set before Value because Value may not exceed Maximum. Files added after the
+        ' count take the copied number past it.
         Me.ProgressBar1.Maximum = intAllCount
-        Me.ProgressBar1.Value = intAllCount_Current
+        Me.ProgressBar1.Value = Math.Min(intAllCount_Current, Me.ProgressBar1.Maximum)
     End Sub
 
     Private Sub OnFileChangedData(ByVal source As Object, ByVal e As System.IO.FileSystemEventArgs)
@@ -1024,7 +1029,7 @@ Public Class frmMain
         Try
             Dim oInfo As New FileInfo(strFullName)
             If oInfo.Exists = False Then Exit Sub
-            If InStr("," & dr("NoBackup").ToString.ToUpper, "," & oInfo.Directory.Name.ToUpper) > 0 Then Exit Sub
+            If InStr("," & dr("NoBackup").ToString.ToUpper & ",", "," & oInfo.Directory.Name.ToUpper & ",") > 0 Then Exit Sub
             Dim strTargetFile As String = dr("TargetFolder") & Mid(strFullName, dr("SourceFolder").ToString.Length + 1)
             Dim strCFileChangeState As String = "신규               "
             If IO.File.Exists(strTargetFile) Then strCFileChangeState = DF_FILE_INFO.fnFileLastWriteTime(strTargetFile).ToString("yyyy-MM-dd HH:mm:ss")
