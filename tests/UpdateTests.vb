@@ -95,6 +95,23 @@ Public Class UpdateTests
     End Sub
 
     <Fact>
+    Public Sub Update_AFailedDownloadPutsNothingInPlace()
+        Dim strDir As String = fnProgramFolder("failed", strAddress)
+        fnPublish("BackPro", "DF.dll", "9.9.9.9", Path.Combine(strBin, "DF.dll"), "Gone.dll", "1.0.0.0", Path.Combine(strBin, "DF.dll"))
+        dicFiles.Remove("/BackPro/Gone.dll")
+        fnRun(strDir, "AUpdater.exe", "BackPro")
+        Assert.True(File.Exists(Path.Combine(strDir, "Update", "DF.dll")))
+        Assert.False(File.Exists(Path.Combine(strDir, "DF.dll")))
+        Assert.Contains("Gone.dll", fnErrors(strDir))
+    End Sub
+
+    <Fact>
+    Public Sub Update_SizeFormatKeepsAnAmountWithSeparators()
+        Dim mtdFormat As Reflection.MethodInfo = Reflection.Assembly.LoadFrom(Path.Combine(strBin, "AUpdater.exe")).GetType("AUpdater.Common").GetMethod("FormatComma")
+        Assert.Equal("1,234,567", mtdFormat.Invoke(Nothing, {"1,234,567"}))
+    End Sub
+
+    <Fact>
     Public Sub Restore_FetchesEveryListedFile()
         Dim strDir As String = fnProgramFolder("restore", strAddress, "DF.dll")
         fnPublish("BackPro", "Prog.exe", strVersion, Path.Combine(strBin, "AUpdater.exe"), "DF.dll", FileVersionInfo.GetVersionInfo(Path.Combine(strBin, "DF.dll")).FileVersion, Path.Combine(strBin, "DF.dll"))

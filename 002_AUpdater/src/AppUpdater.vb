@@ -73,7 +73,9 @@ Public Class WebDownloader
 
     Public Function fnDownLoad(ByVal DownFilePath As String, ByVal DownFileName As String) As Integer
         Dim readbyte(BUFFERSIZE) As Byte
-        Dim fileBuffer As FileStream
+        Dim fileBuffer As FileStream = Nothing
+        Dim fileRes As WebResponse = Nothing
+        Dim stream As System.IO.Stream = Nothing
         Dim readsize As Integer = 0
 
         Try
@@ -85,8 +87,8 @@ Public Class WebDownloader
             End If
 
             Dim fileReq As WebRequest = System.Net.WebRequest.Create(DownFilePath + DownFileName)
-            Dim fileRes As WebResponse = fileReq.GetResponse
-            Dim stream As System.IO.Stream = fileRes.GetResponseStream
+            fileRes = fileReq.GetResponse
+            stream = fileRes.GetResponseStream
 
             fileBuffer = New System.IO.FileStream(targetPath, IO.FileMode.Create)
 
@@ -96,8 +98,8 @@ Public Class WebDownloader
                 readsize = stream.Read(readbyte, OFFSET, BUFFERSIZE)
                 fileBuffer.Write(readbyte, OFFSET, readsize)
 
-                intFileSize = intFileSize + CInt(readsize / 1024)
-                intAllFileSize = intAllFileSize + CInt(readsize / 1024)
+                intFileSize = intFileSize + readsize
+                intAllFileSize = intAllFileSize + readsize
 
                 Application.DoEvents()
             Loop While readsize <> 0
@@ -107,16 +109,23 @@ Public Class WebDownloader
             fileRes.Close()
 
             Threading.Thread.Sleep(50)
+            Return 1
         Catch ex As Exception
             fnErrorReport("WebDownloader::fnDownLoad", ex)
+            Return 0
+        Finally
+            ' Closes what a failure left open; closing again after success does nothing.
+            If fileBuffer IsNot Nothing Then fileBuffer.Close()
+            If stream IsNot Nothing Then stream.Close()
+            If fileRes IsNot Nothing Then fileRes.Close()
         End Try
     End Function
 
     Public Function fnGetFileSize() As Integer
-        Return intFileSize
+        Return CInt(intFileSize / 1024)
     End Function
 
     Public Function fnGetAllFileSize() As Integer
-        Return intAllFileSize
+        Return CInt(intAllFileSize / 1024)
     End Function
 End Class

@@ -51,7 +51,7 @@ Module Common
                     ElseIf Trim(wkmoney) = "" Or wkmoney = "0" Then
                         ReturnMoney = "0"
                     Else
-                        ReturnMoney = Format(Val(wkmoney), "#,##0").ToString
+                        ReturnMoney = Format(Val(wkmoney.Replace(",", "")), "#,##0").ToString
                     End If
                 Catch ex As Exception
                     ReturnMoney = "0"

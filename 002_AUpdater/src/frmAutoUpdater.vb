@@ -25,7 +25,8 @@ Public Class frmAutoUpdater
                 If RESTORE_MODE OrElse File.Exists(strFile) = False OrElse FileVersionInfo.GetVersionInfo(strFile).FileVersion <> dr("Version").ToString Then
                     lblFile.Text = dr("FileName")
                     Application.DoEvents()
-                    webDown.fnDownLoad(My.Settings.SET_UPDATE_URL + PROJECT_CODE + "/", dr("FileName"))
+                    ' A failed download ends the update before anything is put in place.
+                    If webDown.fnDownLoad(My.Settings.SET_UPDATE_URL + PROJECT_CODE + "/", dr("FileName")) = 0 Then Throw New IOException("Download failed: " + dr("FileName"))
                     lblSize.Text = FormatComma(webDown.fnGetAllFileSize) + " KB"
                     arlFiles.Add(dr("FileName"))
                 End If
