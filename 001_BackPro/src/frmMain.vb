@@ -426,8 +426,8 @@ Public Class frmMain
         Dim dirInfo As DirectoryInfo = Nothing
         ' One log file per day, named Log_yyyyMMdd.log. The date is taken when the run starts, so
         ' a run that crosses midnight stays in the starting day's file.
-        Dim strCurrentT As String = Application.StartupPath & "\LOG\Log_" & Now.ToString("yyyyMMdd") & ".log"
-        Dim dtFileInfoOriginal As ArrayList = CType(e.Argument, ArrayList)
+        Dim strLogFile As String = Application.StartupPath & "\LOG\Log_" & Now.ToString("yyyyMMdd") & ".log"
+        Dim arlScheduleRows As ArrayList = CType(e.Argument, ArrayList)
 
         TimerProgress.Start()
 
@@ -437,9 +437,9 @@ Public Class frmMain
             End If
             ' Opened in append mode, so several runs on one day share a file. StreamWriter
             ' defaults to UTF-8, which matches the reader in fnUpdateList_BackJobLog.
-            sw = New StreamWriter(strCurrentT, True)
+            sw = New StreamWriter(strLogFile, True)
 
-            For Each dr As DataRow In dtFileInfoOriginal
+            For Each dr As DataRow In arlScheduleRows
                 dtLastRunDate = dr("LastRunDate")
                 blnFastBackupTF = dr("FastBackup")
                 Try
@@ -656,7 +656,7 @@ Public Class frmMain
     End Sub
 
 
-    Private Sub frmLoad_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub frmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Dim strUpdateTF As String = "-1"
         Me.lblVer.Text = "ver." & Application.ProductVersion
         ' 같은 프로세스가 실행중인지
@@ -666,8 +666,7 @@ Public Class frmMain
         End If
 
         If IO.File.Exists(Application.StartupPath & "\AUpdater.exe") Then
-            Dim strProductName As String = Application.ProductName
-            strUpdateTF = DF.fnInitProgramUpdate(VARS_CONFIG.VAR_PROGRAM_CODE, strProductName, My.Settings.SET_IS_UPDATE)
+            strUpdateTF = DF.fnInitProgramUpdate(VARS_CONFIG.VAR_PROGRAM_CODE, Application.ProductName, My.Settings.SET_IS_UPDATE)
             Select Case strUpdateTF
 
                 Case Is = "1"
@@ -783,7 +782,7 @@ Public Class frmMain
         Call fnRunBackMain(worker, e)
     End Sub
 
-    Private Sub lvBackInfo_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles lvPath.DoubleClick
+    Private Sub lvPath_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles lvPath.DoubleClick
         If lvPath.SelectedItems.Count = 0 Then Exit Sub
         Call fnScheduleModify()
     End Sub
@@ -949,7 +948,7 @@ Public Class frmMain
         Call fnUpdateList_BackJobLog(True)
     End Sub
 
-    Private Sub btnLogDel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnShowLog.Click
+    Private Sub btnShowLog_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnShowLog.Click
         If System.IO.Directory.Exists(Application.StartupPath & "\LOG") = False Then
             System.IO.Directory.CreateDirectory(Application.StartupPath & "\LOG")
         End If
