@@ -33,10 +33,10 @@ Module mdCommonFunction
     ''' <summary>
     ''' WorkIngLogDivNon and any value outside the enum both give an empty label.
     ''' </summary>
-    Public Function fnGetJobLogDivText(ByVal wldWrok As mdCommonFunction.WorkingLogDiv) As String
+    Public Function fnGetJobLogDivText(ByVal wldWork As mdCommonFunction.WorkingLogDiv) As String
 
 
-        Select Case wldWrok
+        Select Case wldWork
 
             Case WorkingLogDiv.WorkIngLogDivDelete
                 Return "삭제"
@@ -117,8 +117,8 @@ Module mdCommonFunction
     End Sub
 
     Public Sub fnErrorReport(ByVal strSender As String, ByVal strExMessage As String, _
-                                  ByVal strExTrann As String, ByVal strEtcMemo As String)
-        Call DF.fnErrorReport(True, strSender, strExMessage, strExTrann, strEtcMemo)
+                                  ByVal strExTrace As String, ByVal strEtcMemo As String)
+        Call DF.fnErrorReport(True, strSender, strExMessage, strExTrace, strEtcMemo)
 
     End Sub
 #End Region

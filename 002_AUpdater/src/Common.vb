@@ -13,13 +13,12 @@ Module Common
         fnErrorReport(strSender, ex.Message, ex.StackTrace, strEtcMemo)
     End Sub
 
-    Public Sub fnErrorReport(ByVal strSender As String, ByVal strExMessage As String, ByVal strExTrann As String, ByVal strEtcMemo As String)
-        Dim strServerAddress As String = ""
-        strServerAddress = "Error_" + Now.ToString("yyyyMMdd") + ".txt"
+    Public Sub fnErrorReport(ByVal strSender As String, ByVal strExMessage As String, ByVal strExTrace As String, ByVal strEtcMemo As String)
+        Dim strErrorFile As String = "Error_" + Now.ToString("yyyyMMdd") + ".txt"
 
         Try
-            Using sw As New System.IO.StreamWriter(strServerAddress, True)
-                sw.WriteLine("[" + Now.ToString + "]" + strSender + vbTab + strExMessage + vbTab + strExTrann + vbTab + strEtcMemo)
+            Using sw As New System.IO.StreamWriter(strErrorFile, True)
+                sw.WriteLine("[" + Now.ToString + "]" + strSender + vbTab + strExMessage + vbTab + strExTrace + vbTab + strEtcMemo)
                 sw.Close()
             End Using
         Catch ex As Exception

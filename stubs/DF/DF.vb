@@ -61,11 +61,11 @@ Public Module DF_COMMON
     ''' <summary>
     ''' With blnFileTF True, appends the error line to the day's error file.
     ''' </summary>
-    Public Sub fnErrorReport(ByVal blnFileTF As Boolean, ByVal strSender As String, ByVal strExMessage As String, ByVal strExTrann As String, ByVal strEtcMemo As String)
+    Public Sub fnErrorReport(ByVal blnFileTF As Boolean, ByVal strSender As String, ByVal strExMessage As String, ByVal strExTrace As String, ByVal strEtcMemo As String)
         If blnFileTF = False Then Exit Sub
         Try
             Using sw As New StreamWriter("Error_" + Now.ToString("yyyyMMdd") + ".txt", True)
-                sw.WriteLine("[" + Now.ToString + "]" + strSender + vbTab + strExMessage + vbTab + strExTrann + vbTab + strEtcMemo)
+                sw.WriteLine("[" + Now.ToString + "]" + strSender + vbTab + strExMessage + vbTab + strExTrace + vbTab + strEtcMemo)
             End Using
         Catch ex As Exception
         End Try
