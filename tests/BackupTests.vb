@@ -1,4 +1,4 @@
-''' <summary>Jobs 5 to 8: backup now, timed and real-time backups, the job log.</summary>
+''' <summary>Backup now, timed and real-time backups, the job log.</summary>
 Public Class BackupTests
     Private ReadOnly strLog As String = fnStartupFile("LOG", "Log_" & Now.ToString("yyyyMMdd") & ".log")
 

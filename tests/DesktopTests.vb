@@ -1,6 +1,6 @@
 Imports Microsoft.Win32
 
-''' <summary>Jobs 10 to 12: auto start, the tray icon and the network drive.</summary>
+''' <summary>Auto start, the tray icon and the network drive.</summary>
 Public Class DesktopTests
 
     ''' <summary>

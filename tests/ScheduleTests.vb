@@ -1,4 +1,4 @@
-''' <summary>Jobs 1 to 4 and 16: the start, the schedule list and its dialog.</summary>
+''' <summary>The start, the schedule list and its dialog.</summary>
 Public Class ScheduleTests
 
     <Fact>

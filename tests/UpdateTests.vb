@@ -1,7 +1,7 @@
 Imports System.Net
 Imports System.Net.Sockets
 
-''' <summary>Jobs 15 and 17 to 19: AUpdater run as its own program against an HTTP server on 127.0.0.1.</summary>
+''' <summary>The hand-over to AUpdater, and AUpdater run as its own program against an HTTP server on 127.0.0.1.</summary>
 Public Class UpdateTests
     Implements IDisposable
 
