@@ -3,9 +3,9 @@
 # stand-in on 127.0.0.1, the shutdown stand-in first on PATH, and the Run key that Windows has.
 set -e
 cd "$(dirname "$0")"
-out=001_BackPro/src/bin/Debug/net48
+out=BackPro/src/bin/Debug/net48
 port=${UPDATE_PORT:-8765}
-dotnet build 001_BackPro/src/BackPro.vbproj -nologo -v q
+dotnet build BackPro/src/BackPro.vbproj -nologo -v q
 sed -i "s#<value>http://.*/</value>#<value>http://127.0.0.1:$port/</value>#" $out/AUpdater.exe.config
 mkdir -p stubs/update-server/BackPro
 [ -f stubs/update-server/BackPro/BackPro.exe ] || cp $out/BackPro.exe stubs/update-server/BackPro/
