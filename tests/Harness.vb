@@ -65,12 +65,15 @@ Module Harness
         File.SetLastWriteTime(strPath, dtWrite)
     End Sub
 
-    ''' <summary>Pumps the form's messages until the condition holds; fails after the timeout.</summary>
+    ''' <summary>
+    ''' Pumps the form's messages until the condition holds; fails after the timeout. Mono times a
+    ''' timer's next tick from when it was handled, so a longer sleep here makes the clock drift.
+    ''' </summary>
     Public Sub fnWait(ByVal fnCondition As Func(Of Boolean), Optional ByVal intSeconds As Integer = 10)
         Dim dtEnd As Date = Now.AddSeconds(intSeconds)
         Do Until fnCondition() OrElse Now > dtEnd
             Application.DoEvents()
-            Threading.Thread.Sleep(20)
+            Threading.Thread.Sleep(1)
         Loop
         Assert.True(fnCondition(), "timed out")
     End Sub
